@@ -431,6 +431,10 @@ Module Common
         Return MsgBox(sMessage, bNeedFeedback, bFirstButtonAsDefault, MessageBoxIcon.Exclamation)
     End Function
 
+    Public Function MsgBox(ByVal sMessage As String) As DialogResult
+        Return MsgBox(sMessage, False, False, MessageBoxIcon.Exclamation)
+    End Function
+
     Public Function MsgBox(ByVal sMessage As String, ByVal bNeedFeedback As Boolean) As DialogResult
         Return MsgBox(sMessage, bNeedFeedback, False, MessageBoxIcon.Exclamation)
     End Function

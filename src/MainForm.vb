@@ -1068,21 +1068,21 @@ Public Class MainForm
                 Else
                     sValue = ControlChars.Quote + ControlChars.Quote
                 End If
-                sValue = sValue + ControlChars.Comma
+                sValue = sValue + ","
 
                 If Not IsDBNull(dr.Item("desc")) Then
                     sValue += ControlChars.Quote & dr.Item("desc") & ControlChars.Quote
                 Else
                     sValue += ControlChars.Quote + ControlChars.Quote
                 End If
-                sValue += ControlChars.Comma
+                sValue += ","
 
                 If Not IsDBNull(dr.Item("datetime")) Then
                     sValue += ControlChars.Quote & dr.Item("datetime") & ControlChars.Quote
                 Else
                     sValue += ControlChars.Quote + ControlChars.Quote
                 End If
-                sValue += ControlChars.Comma
+                sValue += ","
 
                 If Not IsDBNull(dr.Item("category")) Then
                     ' The category is written by name, not id, so GetCategoryId can map it back on
@@ -1092,7 +1092,7 @@ Public Class MainForm
                 Else
                     sValue += ControlChars.Quote + ControlChars.Quote
                 End If
-                sValue += ControlChars.Comma
+                sValue += ","
 
                 If Not IsDBNull(dr.Item("importance")) Then
                     sValue += ControlChars.Quote + Common.GetPriority(dr.Item("importance")) + ControlChars.Quote
