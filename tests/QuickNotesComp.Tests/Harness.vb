@@ -15,7 +15,7 @@ Module Harness
     Public Function Note(ByVal iKey As Integer, ByVal sTitle As String, ByVal iCategory As Integer, Optional ByVal iImportance As Integer = 1) As String
         ' Category 0 leaves the note without one.
         Return "<ApplicationData><key>" & iKey & "</key><title>" & sTitle & "</title><desc>" & sTitle & " desc</desc>" &
-            "<datetime>2026-12-0" & iKey & "T10:00:00+00:00</datetime>" &
+            "<datetime>2026-12-" & Format(iKey Mod 28 + 1, "00") & "T10:00:00+00:00</datetime>" &
             IIf(iCategory = 0, "", "<category>" & iCategory & "</category>") & "<importance>" & iImportance & "</importance></ApplicationData>"
     End Function
 
@@ -47,8 +47,12 @@ Module Harness
         Directory.CreateDirectory(RegKey)
         File.WriteAllText(Path.Combine(Phone, "HKEY_LOCAL_MACHINE", "Ident", "Name"), "TestPhone")
         If bDataFilePath Then File.WriteAllText(Path.Combine(RegKey, "DataFilePath"), "\My Documents\MyNotes.xml")
-        File.WriteAllText(PhoneFile, "<?xml version=""1.0"" standalone=""yes""?><MyNotes>" & sRows & "</MyNotes>")
+        File.WriteAllText(PhoneFile, Notes(sRows))
     End Sub
+
+    Public Function Notes(ByVal sRows As String) As String
+        Return "<?xml version=""1.0"" standalone=""yes""?><MyNotes>" & sRows & "</MyNotes>"
+    End Function
 
     Public Function PhoneFile() As String
         Return Path.Combine(Phone, "My Documents", "MyNotes.xml")
@@ -69,19 +73,34 @@ Module Harness
         Return Sub(f) f.DialogResult = result
     End Function
 
+    'Answers Mono's open or save file dialog with this file
+    Public Function PickFile(ByVal sFile As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                   Dim dialog = f.GetType.GetField("owner", flags).GetValue(f)
+                   CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = sFile
+                   CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dialog), Button).PerformClick()
+               End Sub
+    End Function
+
+    'Starts answering windows: the program's own code can open message boxes without a main window
+    Public Sub Listen()
+        Common.xsdApplicationData = Path.Combine(Path.GetDirectoryName(GetType(MainForm).Assembly.Location), "MyNotes.xsd")
+        Said.Clear()
+        mHandled.Clear()
+        If mTimer IsNot Nothing Then mTimer.Dispose()
+        mTimer = New Timer With {.Interval = 50, .Enabled = True}
+    End Sub
+
     ''' <summary>
     ''' Makes and shows the main window as My.Application does, with the phone plugged in, and
     ''' waits until it has connected.
     ''' </summary>
     Public Function Start() As MainForm
+        Listen()
         Common.AppPath = Computer
-        Common.xsdApplicationData = Path.Combine(Path.GetDirectoryName(GetType(MainForm).Assembly.Location), "MyNotes.xsd")
         Environment.SetEnvironmentVariable("RAPI_DEVICE", Phone)
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
-        Said.Clear()
-        mHandled.Clear()
-        If mTimer IsNot Nothing Then mTimer.Dispose()
-        mTimer = New Timer With {.Interval = 50, .Enabled = True}
         Dim main As New MainForm
         main.Show()
         WaitFor(Function() main.LblMessage.Text.StartsWith("Connected"))
@@ -102,7 +121,7 @@ Module Harness
     ''' the next modal loop at once: one empty dialog takes that.
     ''' </summary>
     Public Sub Finish(ByVal main As MainForm)
-        main.Close()
+        If main.Visible Then main.Close()
         Answer(Reply(DialogResult.Cancel))
         Using f As New Form
             f.ShowDialog()
