@@ -1451,6 +1451,11 @@ Public Class MainForm
 
     Private Sub mnuContents_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuContents.Click
         ' The relative file name is resolved against the current working directory.
-        System.Diagnostics.Process.Start("help_qnotecompanion.html")
+        Try
+            System.Diagnostics.Process.Start("help_qnotecompanion.html")
+        Catch ex As System.ComponentModel.Win32Exception
+            ' Mono finds the desktop's opener for a document but does not run it, so it is run here.
+            System.Diagnostics.Process.Start("xdg-open", "help_qnotecompanion.html")
+        End Try
     End Sub
 End Class

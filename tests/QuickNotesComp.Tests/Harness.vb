@@ -38,6 +38,7 @@ Module Harness
     ''' empty program folder.
     ''' </summary>
     Public Sub NewPhone(ByVal sRows As String, Optional ByVal bDataFilePath As Boolean = True)
+        mAnswers.Clear()
         Dim sRoot As String = Path.Combine(Path.GetTempPath(), "qnc-tests", Guid.NewGuid.ToString("N"))
         Phone = Path.Combine(sRoot, "phone")
         Computer = Path.Combine(sRoot, "computer")
@@ -57,6 +58,28 @@ Module Harness
     Public Function PhoneFile() As String
         Return Path.Combine(Phone, "My Documents", "MyNotes.xml")
     End Function
+
+    'The note of that title as the local file holds it now
+    Public Function SavedNote(ByVal sTitle As String) As DataRow
+        Return New ApplicationData(LocalFile).DataSet.Tables(Common.TableName).Select("title='" & sTitle & "'").SingleOrDefault
+    End Function
+
+    Public Function Titles(ByVal main As MainForm) As String()
+        Return main.lvwNotes.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray
+    End Function
+
+    'Selects the rows of these titles, as a click and ctrl-clicks do
+    Public Sub Pick(ByVal main As MainForm, ByVal ParamArray titles() As String)
+        For Each item As ListViewItem In main.lvwNotes.Items
+            If titles.Contains(item.Text) Then item.Focused = True
+            item.Selected = titles.Contains(item.Text)
+        Next
+    End Sub
+
+    'Raises a control's event as the user's click would, such as OnColumnClick or OnDoubleClick
+    Public Sub Raise(ByVal ctl As Control, ByVal sOn As String, ByVal e As EventArgs)
+        ctl.GetType.GetMethod(sOn, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {e})
+    End Sub
 
     Public Function LocalFile() As String
         Return Path.Combine(Computer, "TestPhone_MyNotes.xml")
@@ -90,6 +113,10 @@ Module Harness
         mHandled.Clear()
         If mTimer IsNot Nothing Then mTimer.Dispose()
         mTimer = New Timer With {.Interval = 50, .Enabled = True}
+        ' A test that failed halfway left its window open.
+        For Each main In Application.OpenForms.OfType(Of MainForm).ToList
+            main.Dispose()
+        Next
     End Sub
 
     ''' <summary>
@@ -118,15 +145,13 @@ Module Harness
 
     ''' <summary>
     ''' Closes the main window. Its FormClosed calls Application.Exit, after which Mono returns
-    ''' the next modal loop at once: one empty dialog takes that.
+    ''' the next modal loop at once: one empty dialog, which the timer cancels otherwise, takes that.
     ''' </summary>
     Public Sub Finish(ByVal main As MainForm)
         If main.Visible Then main.Close()
-        Answer(Reply(DialogResult.Cancel))
         Using f As New Form
             f.ShowDialog()
         End Using
-        mAnswers.Clear()
     End Sub
 
     Private Sub mTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mTimer.Tick
