@@ -44,10 +44,12 @@ Public Class ApplicationData
 
     Public Function GetAll() As DataSet
         Try
-            ' Rows are read into the existing DataSet, not a fresh one. Any read failure is
-            ' ignored and whatever is already loaded is returned.
+            ' Rows are read into the existing DataSet, not a fresh one. A missing file leaves
+            ' whatever is already loaded; a file that can't be read is an error, so that no later
+            ' save overwrites it with the empty tables.
             Me.ds.ReadXml(Me.msDataFile)
         Catch ex As System.Exception
+            If System.IO.File.Exists(Me.msDataFile) Then Throw New Exception("Can't read data file '" + Me.msDataFile + "'! " + ex.Message, ex)
         End Try
 
         Return Me.ds

@@ -68,6 +68,9 @@ Public Class Categories
                 ' it.
                 EnableEdit(False)
                 Me.ListCategories.Focus()
+            Else
+                ' The add failed: stay in add mode so the next Save adds again.
+                Exit Sub
             End If
         Else
             ' Without a focused item the id stays -1.

@@ -80,8 +80,8 @@ Public Class MainForm
     Private Sub MainForm_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If msDeviceFilePath <> String.Empty Then
             If Not IsNothing(appData) Then
-                ' Set by Exit Without Saving; skips the push to the device but still takes the
-                ' local backup.
+                ' Set by Exit Without Saving or a failed push; skips the push to the device but
+                ' still takes the local backup.
                 If mbDontSaveInDevice = False Then
                     If SaveFileToDevice() = False Then
                         ' Answering Yes cancels the close so the user can reconnect and try the
@@ -90,6 +90,8 @@ Public Class MainForm
                             e.Cancel = True
                             Return
                         End If
+                        ' Nothing was pushed, so the local file is kept for the next connect.
+                        mbDontSaveInDevice = True
                     End If
                 End If
 
@@ -1050,9 +1052,10 @@ Public Class MainForm
 
         oProgress.Show()
 
+        Dim thisstreamWriter As StreamWriter = Nothing
         Try
             'Open the export file
-            Dim thisstreamWriter As New StreamWriter(sFilePath)
+            thisstreamWriter = New StreamWriter(sFilePath)
 
             ' Every row of the table is exported, not only the notes visible under the current
             ' category filter.
@@ -1121,6 +1124,7 @@ Public Class MainForm
             MsgBox("Error in exporting data:" + ex.Message)
 
         Finally
+            If Not IsNothing(thisstreamWriter) Then thisstreamWriter.Close()
             oProgress.Close()
         End Try
 
@@ -1200,9 +1204,10 @@ Public Class MainForm
 
         oProgress.Show()
 
+        Dim thisstreamreader As StreamReader = Nothing
         Try
             'Open the import file
-            Dim thisstreamreader As New StreamReader(sFilePath)
+            thisstreamreader = New StreamReader(sFilePath)
 
             sOldLine = ""
 
@@ -1235,8 +1240,9 @@ Public Class MainForm
                         thisImportItem = New Common.NotesRecord(0, "", "", -1, DateAndTime.Now(), 1)
 
                         ' Fields are matched by position, in the same order ExportToFile writes
-                        ' them: title, desc, datetime, category name, priority text.
-                        sArr = sOldLine.Split(",")
+                        ' them: title, desc, datetime, category name, priority text. A quoted
+                        ' record is split only between its quoted fields, so commas inside stay.
+                        sArr = Split(sOldLine, IIf(sOldLine.StartsWith(ControlChars.Quote), ControlChars.Quote & "," & ControlChars.Quote, ","))
 
                         Try
                             For iNdx = 0 To sArr.Length - 1
@@ -1315,6 +1321,7 @@ Public Class MainForm
             MsgBox("Error in importing the CSV file! " & ex.Message)
 
         Finally
+            If Not IsNothing(thisstreamreader) Then thisstreamreader.Close()
             oProgress.Close()
         End Try
 

@@ -39,4 +39,13 @@ Public Class ApplicationDataTests
         Assert.Null(data.GetRow(Common.CatTable, 1))
         Assert.Equal({-1, -1}, {data.GetRow(1)("category"), data.GetRow(2)("category")})
     End Sub
+
+    <Fact>
+    Public Sub Load_AMissingFileGivesEmptyTablesAnUnreadableOneAnError()
+        NewPhone("")
+        Listen()
+        Assert.Equal(0, New ApplicationData(PhoneFile & ".none").GetCount)
+        File.WriteAllText(PhoneFile, "<MyNotes><ApplicationData>")
+        Assert.Throws(Of Exception)(Function() New ApplicationData(PhoneFile))
+    End Sub
 End Class

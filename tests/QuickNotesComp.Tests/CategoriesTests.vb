@@ -32,4 +32,28 @@ Public Class CategoriesTests
         Assert.Equal(-1, SavedNote("Meeting")("category"))
         Finish(main)
     End Sub
+
+    <Fact>
+    Public Sub Categories_AFailedAddStaysAnAddAndRenamesNothing()
+        NewPhone(Sample)
+        Dim main As MainForm = Start()
+        Answer(Sub(f)
+                   Dim cats As Categories = f
+                   ' A new row gets no id, so the data layer answers -1.
+                   cats.CategoryData.DataSet.Tables(Common.CatTable).Columns("id").AutoIncrement = False
+                   Dim item = cats.ListCategories.FindItemWithText("Home")
+                   item.Focused = True
+                   item.Selected = True
+                   cats.CmdAdd.PerformClick()
+                   cats.TxtName.Text = "Garden"
+                   cats.CmdSave.PerformClick()
+                   cats.CmdSave.PerformClick()
+                   cats.CmdCancel.PerformClick()
+                   cats.CmdClose.PerformClick()
+               End Sub, Reply(DialogResult.OK), Reply(DialogResult.OK))
+        main.CmdBrowse.PerformClick()
+        Assert.Equal(2, Said.Count)
+        Assert.Equal("Home", New ApplicationData(LocalFile).GetRow(Common.CatTable, 1)("name"))
+        Finish(main)
+    End Sub
 End Class

@@ -41,7 +41,7 @@ Public Class CsvTests
 
     <Fact>
     Public Sub ExportThenImport_GivesBackTheSameNotes()
-        NewPhone(Note(1, "Buy milk", 1) & Note(2, "Call plumber", 1, 2) & Note(3, "Meeting", 2, 0) & Cat(1, "Home") & Cat(2, "Work"))
+        NewPhone(Note(1, "Buy milk, eggs", 1) & Note(2, "Call plumber", 1, 2) & Note(3, "Meeting", 2, 0) & Cat(1, "Home") & Cat(2, "Work"))
         Dim main As MainForm = Start()
         Dim sCsv As String = Path.Combine(Computer, "notes.csv")
         Answer(PickFile(sCsv), Reply(DialogResult.OK), PickFile(sCsv), Reply(DialogResult.OK))
