@@ -148,7 +148,7 @@ Public Class MainForm
 
             Invoke(d, New Object() {bConnected})
         Else
-            Dim noteTitle As String
+            Dim sCategory As String
             If bConnected Then
 
                 tsBtnConnect.Enabled = False
@@ -177,7 +177,7 @@ Public Class MainForm
 
                         ' "0" selects the "All" entry. Setting the selection fires
                         ' SelectedIndexChanged, which is what fills the list.
-                        noteTitle = "0"
+                        sCategory = "0"
                         ' On failure the UI stays disabled from startup.
                         If GetData() = False Then Exit Sub
 
@@ -185,7 +185,7 @@ Public Class MainForm
 
                         PopulateCategory(CboCategory, True)
 
-                        If noteTitle.Trim <> String.Empty Then SelectCategory(CboCategory, Val(noteTitle))
+                        If sCategory.Trim <> String.Empty Then SelectCategory(CboCategory, Val(sCategory))
 
                         If CboCategory.SelectedIndex < 0 Then
                             If CboCategory.Items.Count > 0 Then
@@ -253,7 +253,7 @@ Public Class MainForm
     End Function
 
     Private Function GetDeviceRegValue(ByVal sValueName As String) As String
-        Dim ValueName As String = String.Empty
+        Dim sValue As String = String.Empty
 
         Try
             ' Returns an empty string when not connected, or when the key or value is missing or
@@ -266,7 +266,7 @@ Public Class MainForm
                     Dim objVal = key.GetValue(sValueName)
 
                     If Not IsNothing(objVal) Then
-                        ValueName = objVal.ToString.Trim
+                        sValue = objVal.ToString.Trim
                     End If
                 End If
                 key.Close()
@@ -275,11 +275,11 @@ Public Class MainForm
             MsgBox("Error in reading from the device registry:" & ex.Message & vbNewLine & "Please check if you have installed " & AppNameSmartPhone & " in your device!")
         End Try
 
-        GetDeviceRegValue = ValueName
+        GetDeviceRegValue = sValue
     End Function
 
     Private Function GetDeviceName() As String
-        Dim ValueName As String = String.Empty
+        Dim sValue As String = String.Empty
 
         Try
             If m_rapi.Connected Then
@@ -292,7 +292,7 @@ Public Class MainForm
                     Dim objVal = key.GetValue("Name")
 
                     If Not IsNothing(objVal) Then
-                        ValueName = objVal.ToString.Trim
+                        sValue = objVal.ToString.Trim
                     End If
                 End If
                 key.Close()
@@ -300,7 +300,7 @@ Public Class MainForm
         Catch ex As Exception
             MsgBox("Error in reading from the device registry:" & ex.Message & vbNewLine & "Please check if you have installed " & AppNameSmartPhone & " in your device!")
         End Try
-        GetDeviceName = ValueName
+        GetDeviceName = sValue
 
     End Function
 
@@ -403,7 +403,7 @@ Public Class MainForm
         Dim dr As DataRow
         Dim itmX As ListViewItem
 
-        Dim sType As String
+        Dim sFilter As String
 
         If bOpenDataFile = True Then
             'Open the data file
@@ -430,17 +430,17 @@ Public Class MainForm
             ' positive key.
             If CboCategory.SelectedIndex >= 0 Then
                 If CboCategory.SelectedValue > 0 Then
-                    sType = "category = " + CboCategory.SelectedValue
+                    sFilter = "category = " + CboCategory.SelectedValue
                 ElseIf CboCategory.SelectedValue = -1 Then
-                    sType = "IsNull(category, -1) = -1 or category < 0"
+                    sFilter = "IsNull(category, -1) = -1 or category < 0"
                 Else
-                    sType = "key > 0"
+                    sFilter = "key > 0"
                 End If
             Else
-                sType = "key > 0"
+                sFilter = "key > 0"
             End If
 
-            For Each dr In ds.Tables(TableName).Select(sType, "title asc")
+            For Each dr In ds.Tables(TableName).Select(sFilter, "title asc")
                 itmX = New ListViewItem(dr.Item("title").ToString)
 
                 ' Column 1 is the hidden Id column (width 0). Delete, edit and change-category
@@ -1164,13 +1164,13 @@ Public Class MainForm
         ' Defaults to the same label as the -1 combo entry.
         Dim cName As String = "Undefined"
 
-        Dim drRows As DataRow
+        Dim drRow As DataRow
 
-        drRows = appData.GetRow(CatTable, id)
+        drRow = appData.GetRow(CatTable, id)
 
-        If Not IsNothing(drRows) Then
-            If Not IsDBNull(drRows.Item("name")) Then
-                cName = drRows.Item("name")
+        If Not IsNothing(drRow) Then
+            If Not IsDBNull(drRow.Item("name")) Then
+                cName = drRow.Item("name")
             End If
 
         End If
