@@ -111,7 +111,7 @@ Public Class Categories
     Private Sub PopulateCategory()
         Dim Item As ListViewItem
         Dim row As DataRow
-        Dim ds As DataSet = New DataSet
+        Dim ds As DataSet
 
         ds = CategoryData.DataSet
         ' With no category table the list stays empty.

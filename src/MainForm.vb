@@ -399,7 +399,7 @@ Public Class MainForm
 
     'Populate the data of the Listview
     Private Sub PopulateListView(ByVal bOpenDataFile As Boolean)
-        Dim ds As New DataSet
+        Dim ds As DataSet
         Dim dr As DataRow
         Dim itmX As ListViewItem
 
@@ -479,7 +479,7 @@ Public Class MainForm
 
     'Populate the category
     Private Sub PopulateCategory(ByRef CboBox As ComboBox, ByVal bAddDefault As Boolean)
-        Dim ds As New DataSet
+        Dim ds As DataSet
         Dim dr As DataRow
         Dim aItems As ArrayList
 
@@ -1024,10 +1024,9 @@ Public Class MainForm
         '   - Importance field in the file output. 
         '   - Priority text added after each record
 
-        Dim ds As New DataSet
+        Dim ds As DataSet
         Dim sValue As String
         Dim iNdx As Integer
-        Dim viewCount As Integer = lvwNotes.Items.Count
 
         ' An existing file is never overwritten; the user must choose a new name.
         If File.Exists(sFilePath) = True Then
@@ -1183,7 +1182,6 @@ Public Class MainForm
         Dim sLine As String
         Dim sOldLine As String
         Dim iCntr As Integer = 1
-        Dim icntr2 As Integer = lvwNotes.Items.Count
         Dim sArr() As String
         Dim ret As Integer
         Dim iNdx As Integer
