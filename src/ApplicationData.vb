@@ -258,10 +258,7 @@ Public Class ApplicationData
         End Try
     End Function
 
-    ''' <summary>
-    ''' The Boolean is returned as Object, and the parameterless overload converts it with CBool.
-    ''' </summary>
-    Public Function SaveFile(ByVal xmlFile As String) As Object
+    Public Function SaveFile(ByVal xmlFile As String) As Boolean
         Try
             ' Save changes.
             Me.ds.WriteXml(xmlFile)
@@ -274,7 +271,7 @@ Public Class ApplicationData
 
     Public Function SaveFile() As Boolean
         ' msDataFile is set only by the constructor that takes a path.
-        Return CBool(SaveFile(Me.msDataFile))
+        Return SaveFile(Me.msDataFile)
     End Function
 
 #End Region
