@@ -453,9 +453,9 @@ Public Class MainForm
                 itmX.ToolTipText = dr.Item("desc")
 
                 ' Importance is used directly as the row's image index. A null importance shows
-                ' image 1, the same default the editor and the CSV import use.
+                ' Normal's image, the same default the editor and the CSV import use.
                 If IsDBNull(dr.Item("importance")) Then
-                    itmX.ImageIndex = 1
+                    itmX.ImageIndex = Common.Priority.Normal
                 Else
                     itmX.ImageIndex = dr.Item("importance")
                 End If
@@ -775,8 +775,8 @@ Public Class MainForm
                 EditForm.CboCategory.SelectedIndex = 0
             End If
 
-            ' Index 1 matches the default importance image used when importance is null.
-            EditForm.CboImportance.SelectedIndex = 1
+            ' Normal matches the default importance image used when importance is null.
+            EditForm.CboImportance.SelectedIndex = Common.Priority.Normal
         End If
 
         If sType = "Add" Or sType = "Duplicate" Then
@@ -1235,7 +1235,7 @@ Public Class MainForm
                         sOldLine = sOldLine + sLine
                         ' Any field missing from the line keeps the default set here. A date that
                         ' fails IsDate stays as the import time.
-                        thisImportItem = New Common.NotesRecord(0, "", "", -1, DateAndTime.Now(), 1)
+                        thisImportItem = New Common.NotesRecord(0, "", "", -1, DateAndTime.Now(), Common.Priority.Normal)
 
                         ' Fields are matched by position, in the same order ExportToFile writes
                         ' them: title, desc, datetime, category name, priority text. A quoted

@@ -16,8 +16,8 @@ Public Class NoteEdit
             CboCategory.SelectedValue = -1
         End If
         If CboImportance.SelectedIndex < 0 Then
-            ' Index 1 is "Normal" in the Low, Normal, High list.
-            CboImportance.SelectedIndex = 1
+            ' The Low, Normal, High list is in Priority order.
+            CboImportance.SelectedIndex = Common.Priority.Normal
         End If
         Me.DialogResult = DialogResult.Yes
     End Sub
